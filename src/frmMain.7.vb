@@ -292,6 +292,6 @@ Partial Public Class frmMain
 
     Private Delegate Sub HThreadGetConfComplete()
     Private Delegate Sub HThreadLabel(s As String, v As Integer)
-    Private Delegate Sub ThreadGetConfCompleteEventHandler()
-    Private Delegate Sub ThreadLabelEventHandler(s As String, v As Integer)
+    Public Delegate Sub ThreadGetConfCompleteEventHandler()
+    Public Delegate Sub ThreadLabelEventHandler(s As String, v As Integer)
 End Class
