@@ -54,4 +54,65 @@ Namespace TList
 
     End Class 'ColumnsTypeConverter
 
+    ''' <summary>
+    ''' A column of the tree-list: the field it shows, its header caption and its width.
+    ''' </summary>
+    <TypeConverter(GetType(ColumnConverter))> _
+    Public Class TreeListColumn
+        Public Fieldname As String
+        Public Caption As String
+        Public Width As Integer = 100
+        Public ReadOnly HeaderFormat As New ColumnHeaderFormat
+
+        Public Sub New(ByVal fieldname As String, ByVal caption As String)
+            Me.Fieldname = fieldname
+            Me.Caption = caption
+        End Sub
+
+        Public Sub New(ByVal fieldname As String, ByVal caption As String, ByVal width As Integer)
+            Me.New(fieldname, caption)
+            Me.Width = width
+        End Sub
+    End Class
+
+    Public Class ColumnHeaderFormat
+        Public TextAlignment As ContentAlignment = ContentAlignment.MiddleLeft
+    End Class
+
+    <TypeConverter(GetType(ColumnsTypeConverter))> _
+    Public Class TreeListColumnCollection
+        Implements IEnumerable(Of TreeListColumn)
+        Private ReadOnly m_List As New List(Of TreeListColumn)
+        Private ReadOnly m_View As TreeListView
+
+        Friend Sub New(ByVal view As TreeListView)
+            m_View = view
+        End Sub
+
+        Public Sub Add(ByVal column As TreeListColumn)
+            m_List.Add(column)
+            m_View.Invalidate()
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return m_List.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As TreeListColumn
+            Get
+                Return m_List(index)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator(Of TreeListColumn) Implements IEnumerable(Of TreeListColumn).GetEnumerator
+            Return m_List.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return m_List.GetEnumerator()
+        End Function
+    End Class
+
 End Namespace
