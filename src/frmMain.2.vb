@@ -204,6 +204,8 @@ Partial Public Class frmMain
         If Trim(user_fio).Length = 0 Then
             user_fio = Err_User
         End If
+        ' An account without a domain part (not on Windows) gets the Windows form MACHINE\user.
+        If user_fio.IndexOf("\") < 0 Then user_fio = Environment.MachineName & "\" & user_fio
         s_n1 = Trim(user_fio.Substring(user_fio.IndexOf("\") + 1).ToUpper)
         s_n2 = Trim(user_fio.Substring(0, user_fio.IndexOf("\")).ToUpper)
 
@@ -236,7 +238,8 @@ Partial Public Class frmMain
 
         'Получение необходимых IP-адресов
         Dim hostInfo As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry("127.0.0.1")
-        Dim hostname As String = hostInfo.HostName
+        ' Upper-cased as Cfk names the file, so it is found where names are case-sensitive too.
+        Dim hostname As String = hostInfo.HostName.ToUpper
 
         Dim fExists = File.Exists(PCfkDir & "\" & hostname & RCfk)
         If fExists = True Then

@@ -746,9 +746,9 @@ Partial Public Class frmMain
         If Not (TrvGroup.SelectedNode Is Nothing) Then
             Dim fN1 As String = fN.Trim()
             If fN1 <> "" Then
-                ' A name without a colon, like the one Cfk produces, is taken as relative to
-                ' PCfkDir. A path with a drive letter is used as it stands.
-                If fN1.IndexOf(":") < 0 Then
+                ' A name that is not rooted, like the one Cfk produces, is taken as relative to
+                ' PCfkDir. A rooted path (drive letter or /) is used as it stands.
+                If Not Path.IsPathRooted(fN1) Then
                     fN1 = PCfkDir & "\" & fN1
                 End If
                 ' A missing file only shows the not-found message. The list and fN are left as
