@@ -1,0 +1,123 @@
+Imports System.Threading
+Imports System.Runtime.ExceptionServices
+Imports KeeperConf
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs test code on one thread that pumps window messages, as the program's UI thread does;
+''' answers the modal dialogs the code opens, in the order the test expects them; and starts each
+''' test with an empty program folder and no stored settings (the test run's HOME is a temporary
+''' folder, see README).
+''' </summary>
+Public Module Ui
+    Private m_Host As Control
+    Private ReadOnly m_Answers As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private ReadOnly m_Unexpected As New List(Of String)
+
+    Private Sub StartThread()
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                m_Host = New Control()
+                                m_Host.CreateControl()
+                                Dim h As IntPtr = m_Host.Handle
+                                Dim timer As New Windows.Forms.Timer With {.Interval = 50}
+                                AddHandler timer.Tick, AddressOf AnswerDialogs
+                                timer.Start()
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>Runs body on the UI thread with a clean program state, and fails when the body
+    ''' fails, when a dialog came that the test did not expect, or when an expected one never
+    ''' came.</summary>
+    Public Sub Run(ByVal body As Action)
+        If m_Host Is Nothing Then StartThread()
+        Dim err As ExceptionDispatchInfo = Nothing
+        m_Host.Invoke(New MethodInvoker(Sub()
+                                            Try
+                                                Reset()
+                                                body()
+                                            Catch ex As Exception
+                                                err = ExceptionDispatchInfo.Capture(ex)
+                                            Finally
+                                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                    f.Dispose()
+                                                Next
+                                            End Try
+                                        End Sub))
+        If err IsNot Nothing Then err.Throw()
+        Assert.Empty(m_Unexpected)
+        Assert.Empty(m_Answers)
+    End Sub
+
+    ''' <summary>The next modal dialog must be a T; handler reads it and closes it.</summary>
+    Public Sub Answer(Of T As Form)(ByVal handler As Action(Of T))
+        m_Answers.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) handler(CType(f, T))))
+    End Sub
+
+    ''' <summary>The next modal dialog must be the program's message box; returns nothing, but
+    ''' adds its text to the list given.</summary>
+    Public Sub AnswerMessage(ByVal texts As List(Of String))
+        Answer(Of frmMsg)(Sub(f)
+                              texts.Add(f.lbl.Text)
+                              f.btnOk.PerformClick()
+                          End Sub)
+    End Sub
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible OrElse Not f.Modal Then Continue For
+            If m_Answers.Count > 0 AndAlso m_Answers.Peek().Key.IsInstanceOfType(f) Then
+                m_Answers.Dequeue().Value.Invoke(f)
+            Else
+                Dim msg As frmMsg = TryCast(f, frmMsg)
+                m_Unexpected.Add(f.GetType().Name & If(msg IsNot Nothing, ": " & msg.lbl.Text, ""))
+                f.Close()
+            End If
+            Exit For
+        Next
+    End Sub
+
+    ''' <summary>Pumps messages until cond holds, for work the program does on its own thread.</summary>
+    Public Sub WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do Until cond()
+            If Now > until Then Throw New TimeoutException("condition not met in " & seconds & " s")
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>Opens the main window as the program does at start.</summary>
+    Public Function OpenMain() As frmMain
+        Dim f As New frmMain
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>The folder the program keeps its .cfk files in.</summary>
+    Public Function CfkDir() As String
+        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), Manufacturer, Product)
+    End Function
+
+    ''' <summary>A file of tests/data, as copied beside the tests.</summary>
+    Public Function Data(ByVal name As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", name)
+    End Function
+
+    Private Sub Reset()
+        m_Answers.Clear()
+        m_Unexpected.Clear()
+        If Directory.Exists(CfkDir) Then Directory.Delete(CfkDir, True)
+        If GetAllSettings(MyName, MySection) IsNot Nothing OrElse GetAllSettings(MyName, MySectionPar) IsNot Nothing Then DeleteSetting(MyName)
+        tUserName = "" : tPassword = "" : bCurrent = False
+        Environment.SetEnvironmentVariable("KEEPERCONF_WMI_REPOSITORY", Data("wmi"))
+    End Sub
+End Module
