@@ -102,6 +102,47 @@ Public Module Ui
         Return f
     End Function
 
+    ''' <summary>Scans as a user does: with no target the picture button (this computer), else
+    ''' the name typed in the box and the button beside it; waits until the scan ended and returns
+    ''' the status line.</summary>
+    Public Function Scan(ByVal f As frmMain, Optional ByVal target As String = Nothing) As String
+        If target Is Nothing Then
+            f.btnCurrComp.PerformClick()
+        Else
+            f.txtIPComp.Text = target
+            f.btnStart.PerformClick()
+        End If
+        WaitFor(Function() f.btnStart.Enabled AndAlso f.btnCurrComp.Enabled)
+        Application.DoEvents()
+        Return f.lblError.Text
+    End Function
+
+    ''' <summary>Selects the group whose tag is given, as a click in the group tree does, and
+    ''' returns the rows the tree-list then shows: each top row with its child rows.</summary>
+    Public Function Group(ByVal f As frmMain, ByVal tag As String) As List(Of TList.Node)
+        For Each root As TreeNode In f.TrvGroup.Nodes
+            For Each n As TreeNode In {root}.Concat(root.Nodes.Cast(Of TreeNode))
+                If CStr(n.Tag) = tag Then
+                    f.TrvGroup.SelectedNode = n
+                    Application.DoEvents()
+                    Return f.TLsvData.Nodes.ToList()
+                End If
+            Next
+        Next
+        Throw New ArgumentException("no group " & tag)
+    End Function
+
+    ''' <summary>The value of the child row with the caption given, in the first top row whose
+    ''' own text starts with head; Nothing where there is none.</summary>
+    Public Function Value(ByVal rows As List(Of TList.Node), ByVal head As String, ByVal caption As String) As String
+        For Each top As TList.Node In rows.Where(Function(r) r(0).StartsWith(head))
+            For Each n As TList.Node In top.Nodes
+                If n(0) = caption Then Return n(1)
+            Next
+        Next
+        Return Nothing
+    End Function
+
     ''' <summary>The folder the program keeps its .cfk files in.</summary>
     Public Function CfkDir() As String
         Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), Manufacturer, Product)
