@@ -87,9 +87,11 @@ Public Class frmActiv
 
         Dim mdes As New Simple3Des(N_VerAct)
         If ofdlg.FileName <> "" And System.IO.File.Exists(ofdlg.FileName) Then
-            Dim RR As New ResourceReader(ofdlg.FileName)
-            Dim des As IDictionaryEnumerator = RR.GetEnumerator
+            Dim RR As ResourceReader = Nothing
             Try
+                ' A file that is no resource file at all is refused like a damaged one.
+                RR = New ResourceReader(ofdlg.FileName)
+                Dim des As IDictionaryEnumerator = RR.GetEnumerator
                 While des.MoveNext
                     Select Case des.Key
                         Case "i1"
@@ -230,7 +232,7 @@ Public Class frmActiv
                 My.Settings.Save()
 
             End If
-            RR.Close()
+            If RR IsNot Nothing Then RR.Close()
         Else
             flsh = True
 
