@@ -70,11 +70,40 @@ Public Module Ui
                           End Sub)
     End Sub
 
+    ''' <summary>The next modal dialog must be a file dialog: it is given the path (Nothing:
+    ''' cancelled), as a user types it and presses Open or Save.</summary>
+    Public Sub AnswerFile(ByVal path As String)
+        Answer(Of Form)(Sub(f)
+                            Dim any As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                            Dim dlg As Object = f.GetType().GetField("owner", any).GetValue(f)
+                            Dim field = Function(name As String) CType(GetType(FileDialog).GetField(name, any).GetValue(dlg), Control)
+                            If path Is Nothing Then
+                                CType(field("cancelButton"), Button).PerformClick()
+                            Else
+                                field("fileNameComboBox").Text = path
+                                CType(field("openSaveButton"), Button).PerformClick()
+                            End If
+                        End Sub)
+    End Sub
+
+    Private ReadOnly m_Answering As New HashSet(Of Form)
+
+    ' A handler may open the next dialog, so it runs from the message queue and not inside this
+    ' tick: under Mono the timer does not tick again while its tick handler runs.
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse Not f.Modal Then Continue For
+            If Not f.Visible OrElse Not f.Modal OrElse m_Answering.Contains(f) Then Continue For
+            m_Answering.Add(f)
             If m_Answers.Count > 0 AndAlso m_Answers.Peek().Key.IsInstanceOfType(f) Then
-                m_Answers.Dequeue().Value.Invoke(f)
+                Dim handler As Action(Of Form) = m_Answers.Dequeue().Value
+                m_Host.BeginInvoke(New MethodInvoker(Sub()
+                                                         Try
+                                                             handler(f)
+                                                         Catch ex As Exception
+                                                             m_Unexpected.Add(f.GetType().Name & ": " & ex.ToString())
+                                                             f.Close()
+                                                         End Try
+                                                     End Sub))
             Else
                 Dim msg As frmMsg = TryCast(f, frmMsg)
                 m_Unexpected.Add(f.GetType().Name & If(msg IsNot Nothing, ": " & msg.lbl.Text, ""))
