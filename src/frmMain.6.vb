@@ -434,7 +434,7 @@ Partial Public Class frmMain
         SetRowArrPar(i, STag_security, "WindowsDefender", "DefenderState", IIf(Lang = "1", "статус службы", "state"))
         SetRowArrPar(i, STag_security, "WindowsDefender", "DefenderWorking", IIf(Lang = "1", "защитник включен", "working"))
         SetRowArrPar(i, STag_security, "WindowsDefender", "VersionSignature", IIf(Lang = "1", "версия определений", "version signature"))
-        SetRowArrPar(i, STag_security, "WindowsDefender", "EngineVersion", IIf(Lang = "1", "версия модуля", "engine version"))
+        SetRowArrPar(i, STag_security, "WindowsDefender", "VersionEngine", IIf(Lang = "1", "версия модуля", "engine version"))
 
         SetRowArrPar(i, STag_security, "AntiVirus", "Name", IIf(Lang = "1", "Антивирус", "Antivirus"))
         SetRowArrPar(i, STag_security, "AntiVirus", "Version", IIf(Lang = "1", "версия", "version"))

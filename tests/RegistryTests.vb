@@ -14,6 +14,11 @@ Public Class RegistryTests
 [Win32_Service]
 Name = ""avsvc""
 State = ""Running""
+[Win32_Service]
+Name = ""WinDefend""
+State = ""Running""
+[HKLM\SOFTWARE\Microsoft\Windows Defender\Signature Updates]
+EngineVersion = ""1.1.24090.11""
 [HKLM\SOFTWARE\Microsoft\Windows NT\CurrentVersion]
 ProductId = ""00330-80000-00000-AA417""
 DigitalProductId = {DigitalProductId("KCQ6B-RWJ7D-XY3PH-M8T4F-V2G9B")}
@@ -101,6 +106,7 @@ DriverODBCVer = ""03.50""
                    Assert.Equal("Running", Ui.Value(rows, "Antivirus - Shield AV", "state"))
                    Assert.Equal("16.1", Ui.Value(rows, "Antivirus - Shield AV", "version"))
                    Assert.Equal("False", Ui.Value(rows, "Antivirus - Shield AV", "state update"))
+                   Assert.Equal("1.1.24090.11", Ui.Value(rows, "Windows defender", "engine version"))
 
                    rows = Ui.Group(f, "variable")
                    Assert.Equal("C:\Windows\TEMP", Ui.Value(rows, "name - TEMP", "value"))
