@@ -86,14 +86,22 @@ Public Module Ui
                         End Sub)
     End Sub
 
-    Private ReadOnly m_Answering As New HashSet(Of Form)
+    Private ReadOnly m_Answering As New Dictionary(Of Form, Date)
 
     ' A handler may open the next dialog, so it runs from the message queue and not inside this
     ' tick: under Mono the timer does not tick again while its tick handler runs.
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not f.Visible OrElse Not f.Modal OrElse m_Answering.Contains(f) Then Continue For
-            m_Answering.Add(f)
+            If Not f.Visible OrElse Not f.Modal Then Continue For
+            If m_Answering.ContainsKey(f) Then
+                ' An answer that did not close its dialog would hang the run.
+                If Now > m_Answering(f).AddSeconds(10) Then
+                    m_Unexpected.Add(f.GetType().Name & " still open after its answer")
+                    f.Close()
+                End If
+                Continue For
+            End If
+            m_Answering(f) = Now
             If m_Answers.Count > 0 AndAlso m_Answers.Peek().Key.IsInstanceOfType(f) Then
                 Dim handler As Action(Of Form) = m_Answers.Dequeue().Value
                 m_Host.BeginInvoke(New MethodInvoker(Sub()
@@ -111,6 +119,11 @@ Public Module Ui
             End If
             Exit For
         Next
+    End Sub
+
+    ''' <summary>A key pressed on a control: its KeyDown handlers run as for the real key.</summary>
+    Public Sub Press(ByVal c As Control, ByVal key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(key)})
     End Sub
 
     ''' <summary>Pumps messages until cond holds, for work the program does on its own thread.</summary>
@@ -185,6 +198,7 @@ Public Module Ui
     Private Sub Reset()
         m_Answers.Clear()
         m_Unexpected.Clear()
+        m_Answering.Clear()
         If Directory.Exists(CfkDir) Then Directory.Delete(CfkDir, True)
         If GetAllSettings(MyName, MySection) IsNot Nothing OrElse GetAllSettings(MyName, MySectionPar) IsNot Nothing Then DeleteSetting(MyName)
         tUserName = "" : tPassword = "" : bCurrent = False
