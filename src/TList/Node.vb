@@ -116,6 +116,11 @@ Namespace TList
 
         Public Sub Clear()
             m_List.Clear()
+            ' The view's own rows take its focus and selection with them.
+            If OwnerNode Is Nothing Then
+                m_View.FocusedNode = Nothing
+                m_View.NodesSelection.Clear()
+            End If
             If View IsNot Nothing Then View.NodesChanged()
         End Sub
 
