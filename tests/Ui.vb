@@ -71,7 +71,8 @@ Public Module Ui
     End Sub
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+        ' The last opened first: a message box over a dialog is answered before the dialog.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToList()
             If Not f.Visible OrElse Not f.Modal Then Continue For
             If m_Answers.Count > 0 AndAlso m_Answers.Peek().Key.IsInstanceOfType(f) Then
                 m_Answers.Dequeue().Value.Invoke(f)
