@@ -91,7 +91,8 @@ Public Module Ui
     ' A handler may open the next dialog, so it runs from the message queue and not inside this
     ' tick: under Mono the timer does not tick again while its tick handler runs.
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+        ' The last opened first: a message box over a dialog is answered before the dialog.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToList()
             If Not f.Visible OrElse Not f.Modal Then Continue For
             If m_Answering.ContainsKey(f) Then
                 ' An answer that did not close its dialog would hang the run.
