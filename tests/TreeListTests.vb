@@ -88,24 +88,19 @@ Public Class TreeListTests
                End Sub)
     End Sub
 
-    ''' <summary>Types the text and clicks Search after the answer returned: under Mono the timer
-    ''' that answers dialogs does not tick while an answer runs, so it could not answer the message
-    ''' box the click opens.</summary>
-    Private Sub Search(ByVal s As frmSearch, ByVal text As String)
-        s.txtSearch.Text = text
-        s.BeginInvoke(New MethodInvoker(AddressOf s.btnSearch.PerformClick))
-    End Sub
-
     <Fact>
     Public Sub SearchSaysSoWhenTheTextIsEmptyOrNotFound()
         Ui.Run(Sub()
                    Dim f As frmMain = OpenWith("sample.cfk")
                    Dim texts As New List(Of String)
-                   Ui.Answer(Of frmSearch)(Sub(s) Search(s, ""))
-                   Ui.AnswerMessage(texts)
-                   Ui.Answer(Of frmSearch)(Sub(s) Search(s, "no such row"))
-                   Ui.AnswerMessage(texts)
-                   Ui.Answer(Of frmSearch)(Sub(s) s.Close())
+                   Ui.Answer(Of frmSearch)(Sub(s)
+                                               For Each text As String In {"", "no such row"}
+                                                   s.txtSearch.Text = text
+                                                   Ui.AnswerMessage(texts)
+                                                   s.btnSearch.PerformClick()
+                                               Next
+                                               s.Close()
+                                           End Sub)
                    f.MenuItemSearchTLsvData.PerformClick()
                    Assert.Equal({"Enter value for search", "Data isn't found"}, texts)
                End Sub)
