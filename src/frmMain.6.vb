@@ -252,14 +252,14 @@ Partial Public Class frmMain
         SetRowArrPar(i, STag_disk, "DiskDrive", "Status", IIf(Lang = "1", "статус", "status"))
 
         ' CDROM, Floppy and Modem groups share the same three rows: an uncaptioned Name, then
-        ' Manufacturer and State.
+        ' Manufacturer and Status.
         SetRowArrPar(i, STag_disk, "Device_CDROM", "Name", IIf(Lang = "1", "", ""))
         SetRowArrPar(i, STag_disk, "Device_CDROM", "Manufacturer", IIf(Lang = "1", "производитель", "manufacturer"))
-        SetRowArrPar(i, STag_disk, "Device_CDROM", "State", IIf(Lang = "1", "статус", "state"))
+        SetRowArrPar(i, STag_disk, "Device_CDROM", "Status", IIf(Lang = "1", "статус", "state"))
 
         SetRowArrPar(i, STag_disk, "Device_Floppy", "Name", IIf(Lang = "1", "", ""))
         SetRowArrPar(i, STag_disk, "Device_Floppy", "Manufacturer", IIf(Lang = "1", "производитель", "manufacturer"))
-        SetRowArrPar(i, STag_disk, "Device_Floppy", "State", IIf(Lang = "1", "статус", "state"))
+        SetRowArrPar(i, STag_disk, "Device_Floppy", "Status", IIf(Lang = "1", "статус", "state"))
 
         SetRowArrPar(i, STag_disk, "LogicalDisk", "Name", IIf(Lang = "1", "", ""))
         SetRowArrPar(i, STag_disk, "LogicalDisk", "Description", IIf(Lang = "1", "описание", "description"))
@@ -318,7 +318,7 @@ Partial Public Class frmMain
 
         SetRowArrPar(i, STag_modem, "Device_Modem", "Name", IIf(Lang = "1", "", ""))
         SetRowArrPar(i, STag_modem, "Device_Modem", "Manufacturer", IIf(Lang = "1", "производитель", "manufacturer"))
-        SetRowArrPar(i, STag_modem, "Device_Modem", "State", IIf(Lang = "1", "статус", "state"))
+        SetRowArrPar(i, STag_modem, "Device_Modem", "Status", IIf(Lang = "1", "статус", "state"))
 
         SetRowArrPar(i, STag_sound, "SoundDevice", "Name", IIf(Lang = "1", "", ""))
         SetRowArrPar(i, STag_sound, "SoundDevice", "Manufacturer", IIf(Lang = "1", "производитель", "manufacturer"))
@@ -428,7 +428,7 @@ Partial Public Class frmMain
         SetRowArrPar(i, STag_security, "Firewall", "FirewallState", IIf(Lang = "1", "статус службы", "firewall state"))
         SetRowArrPar(i, STag_security, "Firewall", "FirewallEnable", IIf(Lang = "1", "брандмауэр включен", "firewall enable"))
         SetRowArrPar(i, STag_security, "Firewall", "NotificationsDisable", IIf(Lang = "1", "уведомления отключены", "notifications disable"))
-        SetRowArrPar(i, STag_security, "Firewall", "DoNotAllowExceptions", IIf(Lang = "1", "блокировать все подключения", "do not allow exceptions"))
+        SetRowArrPar(i, STag_security, "Firewall", "DoNotExceptions", IIf(Lang = "1", "блокировать все подключения", "do not allow exceptions"))
 
         SetRowArrPar(i, STag_security, "WindowsDefender", "", IIf(Lang = "1", "Защитник Windows", "Windows defender"))
         SetRowArrPar(i, STag_security, "WindowsDefender", "DefenderState", IIf(Lang = "1", "статус службы", "state"))

@@ -17,6 +17,11 @@ State = ""Running""
 [Win32_Service]
 Name = ""WinDefend""
 State = ""Running""
+[Win32_Service]
+Name = ""MpsSvc""
+State = ""Running""
+[HKLM\SYSTEM\CurrentControlSet\Services\SharedAccess\Parameters\FirewallPolicy\PublicProfile]
+DoNotAllowExceptions = dword:1
 [HKLM\SOFTWARE\Microsoft\Windows Defender\Signature Updates]
 EngineVersion = ""1.1.24090.11""
 [HKLM\SOFTWARE\Microsoft\Windows NT\CurrentVersion]
@@ -107,6 +112,7 @@ DriverODBCVer = ""03.50""
                    Assert.Equal("16.1", Ui.Value(rows, "Antivirus - Shield AV", "version"))
                    Assert.Equal("False", Ui.Value(rows, "Antivirus - Shield AV", "state update"))
                    Assert.Equal("1.1.24090.11", Ui.Value(rows, "Windows defender", "engine version"))
+                   Assert.Equal("1", Ui.Value(rows, "Firewall Windows", "do not allow exceptions"))
 
                    rows = Ui.Group(f, "variable")
                    Assert.Equal("C:\Windows\TEMP", Ui.Value(rows, "name - TEMP", "value"))

@@ -27,6 +27,7 @@ Public Class ScanTests
                    Assert.DoesNotContain("Description = Static adapter", cfk)
                    Assert.Equal("LOCALHOST.cfk", f.lblFile.Text)
                    Assert.Equal("TESTPC", Ui.Value(f.TLsvData.Nodes.ToList(), "Computer", "network computer"))
+                   Assert.Equal("OK", Ui.Value(Ui.Group(f, "disk"), "DVD drive", "state"))
                End Sub)
     End Sub
 
