@@ -49,9 +49,7 @@ Public Class FileTests
     Public Sub SaveWritesTheTickedGroupsAsHtmlAndKeepsTheTicks()
         Ui.Run(Sub()
                    Dim html As String = Path.Combine(Path.GetDirectoryName(CopyOf("sample.cfk", "x.cfk")), "report.html")
-                   Directory.CreateDirectory(Ui.CfkDir)
-                   File.Copy(Ui.Data("sample.cfk"), Path.Combine(Ui.CfkDir, Net.Dns.GetHostEntry("127.0.0.1").HostName.ToUpper & ".cfk"))
-                   Dim f As frmMain = Ui.OpenMain()
+                   Dim f As frmMain = Ui.OpenMain("sample.cfk")
                    Ui.Answer(Of frmSave)(Sub(d)
                                              d.TrvGroup.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) CStr(n.Tag) = "cpu").Checked = False
                                              d.BtnOKCancelControl1.BtnOKControl1.Button1.PerformClick()

@@ -17,9 +17,7 @@ Public Class KeyTests
                    Assert.Equal("user F2", tUserName)
 
                    ' Esc in the group choice cancels the report: no save dialog follows.
-                   Dim cfk As String = Path.Combine(Ui.CfkDir, Net.Dns.GetHostEntry("127.0.0.1").HostName.ToUpper & ".cfk")
-                   File.Copy(Ui.Data("sample.cfk"), cfk)
-                   Dim g As frmMain = Ui.OpenMain()
+                   Dim g As frmMain = Ui.OpenMain("sample.cfk")
                    Ui.Answer(Of frmSave)(Sub(d) Ui.Press(d.TabControl1, Keys.Escape))
                    g.MenuItemFileSave.PerformClick()
 

@@ -6,13 +6,6 @@ Imports KeeperConf
 ''' dialog, the search and select all.</summary>
 Public Class TreeListTests
 
-    ''' <summary>Opens the main window with a file of tests/data saved as this computer's.</summary>
-    Private Function OpenWith(ByVal cfk As String) As frmMain
-        Directory.CreateDirectory(Ui.CfkDir)
-        File.Copy(Ui.Data(cfk), Path.Combine(Ui.CfkDir, Net.Dns.GetHostEntry("127.0.0.1").HostName.ToUpper & ".cfk"))
-        Return Ui.OpenMain()
-    End Function
-
     ''' <summary>Gives the tree-list a mouse press or a key, as its window would.</summary>
     Private Sub Send(ByVal t As TList.TreeListView, ByVal handler As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, {e})
@@ -26,7 +19,7 @@ Public Class TreeListTests
     <Fact>
     Public Sub SelectedGroupShowsItsSectionsAndParametersShadingTheSectionRows()
         Ui.Run(Sub()
-                   Dim f As frmMain = OpenWith("services.cfk")
+                   Dim f As frmMain = Ui.OpenMain("services.cfk")
                    Dim rows = Ui.Group(f, "service")
                    Assert.Equal({"Dhcp", "Eventlog", "Fax", "Spooler", "W32Time", "WSearch"}, rows.Select(Function(n) n(0)).ToArray())
                    Assert.Equal("Print Spooler", Ui.Value(rows, "Spooler", "display name"))
@@ -43,7 +36,7 @@ Public Class TreeListTests
     <Fact>
     Public Sub F4OpensPropertiesOfTheRowClickedThenMovedToWithDown()
         Ui.Run(Sub()
-                   Dim f As frmMain = OpenWith("sample.cfk")
+                   Dim f As frmMain = Ui.OpenMain("sample.cfk")
                    Dim shown As String = ""
                    ClickRow(f.TLsvData, 5)
                    Assert.Equal("user name", f.TLsvData.FocusedNode(0))
@@ -61,7 +54,7 @@ Public Class TreeListTests
     <Fact>
     Public Sub SearchFindsTheNextMatchingRowAfterTheFocusedOneAndScrollsToIt()
         Ui.Run(Sub()
-                   Dim f As frmMain = OpenWith("services.cfk")
+                   Dim f As frmMain = Ui.OpenMain("services.cfk")
                    ' A row focused in another group does not carry over: the search starts at
                    ' the first row, whose text fills the search box.
                    ClickRow(f.TLsvData, 2)
@@ -91,7 +84,7 @@ Public Class TreeListTests
     <Fact>
     Public Sub SearchSaysSoWhenTheTextIsEmptyOrNotFound()
         Ui.Run(Sub()
-                   Dim f As frmMain = OpenWith("sample.cfk")
+                   Dim f As frmMain = Ui.OpenMain("sample.cfk")
                    Dim texts As New List(Of String)
                    Ui.Answer(Of frmSearch)(Sub(s)
                                                For Each text As String In {"", "no such row"}
@@ -109,7 +102,7 @@ Public Class TreeListTests
     <Fact>
     Public Sub SelectAllSelectsEveryRow()
         Ui.Run(Sub()
-                   Dim f As frmMain = OpenWith("sample.cfk")
+                   Dim f As frmMain = Ui.OpenMain("sample.cfk")
                    f.MenuItemSelectAllTLsvData.PerformClick()
                    Dim all = f.TLsvData.Nodes.SelectMany(Function(n) {n}.Concat(n.Nodes)).ToArray()
                    Assert.Equal(all, f.TLsvData.NodesSelection.ToArray())

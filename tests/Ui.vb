@@ -137,8 +137,13 @@ Public Module Ui
         Loop
     End Sub
 
-    ''' <summary>Opens the main window as the program does at start.</summary>
-    Public Function OpenMain() As frmMain
+    ''' <summary>Opens the main window as the program does at start; with a file of tests/data
+    ''' saved first as this computer's report, which the start then shows.</summary>
+    Public Function OpenMain(Optional ByVal saved As String = Nothing) As frmMain
+        If saved IsNot Nothing Then
+            Directory.CreateDirectory(CfkDir)
+            File.Copy(Data(saved), Path.Combine(CfkDir, Net.Dns.GetHostEntry("127.0.0.1").HostName.ToUpper & ".cfk"))
+        End If
         Dim f As New frmMain
         f.Show()
         Application.DoEvents()

@@ -81,38 +81,17 @@ Namespace TList
 
     <TypeConverter(GetType(ColumnsTypeConverter))> _
     Public Class TreeListColumnCollection
-        Implements IEnumerable(Of TreeListColumn)
-        Private ReadOnly m_List As New List(Of TreeListColumn)
+        Inherits ObjectModel.Collection(Of TreeListColumn)
         Private ReadOnly m_View As TreeListView
 
         Friend Sub New(ByVal view As TreeListView)
             m_View = view
         End Sub
 
-        Public Sub Add(ByVal column As TreeListColumn)
-            m_List.Add(column)
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal column As TreeListColumn)
+            MyBase.InsertItem(index, column)
             m_View.Invalidate()
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_List.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As TreeListColumn
-            Get
-                Return m_List(index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of TreeListColumn) Implements IEnumerable(Of TreeListColumn).GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
     End Class
 
 End Namespace

@@ -88,8 +88,7 @@ Namespace TList
     ''' The child rows of a node, or the top rows of a view.
     ''' </summary>
     Public Class NodeCollection
-        Implements IEnumerable(Of Node)
-        Private ReadOnly m_List As New List(Of Node)
+        Inherits ObjectModel.Collection(Of Node)
         Friend ReadOnly OwnerNode As Node
         Private ReadOnly m_View As TreeListView
 
@@ -108,14 +107,14 @@ Namespace TList
             End Get
         End Property
 
-        Public Sub Add(ByVal n As Node)
-            m_List.Add(n)
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal n As Node)
+            MyBase.InsertItem(index, n)
             n.Attach(Me)
             If View IsNot Nothing Then View.NodesChanged()
         End Sub
 
-        Public Sub Clear()
-            m_List.Clear()
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
             ' The view's own rows take its focus and selection with them.
             If OwnerNode Is Nothing Then
                 m_View.FocusedNode = Nothing
@@ -123,30 +122,6 @@ Namespace TList
             End If
             If View IsNot Nothing Then View.NodesChanged()
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_List.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Node
-            Get
-                Return m_List(index)
-            End Get
-        End Property
-
-        Friend Function IndexOf(ByVal n As Node) As Integer
-            Return m_List.IndexOf(n)
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of Node) Implements IEnumerable(Of Node).GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
     End Class
 
 End Namespace

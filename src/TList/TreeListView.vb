@@ -250,41 +250,22 @@ Namespace TList
     ''' The selected rows of a view.
     ''' </summary>
     Public Class NodesSelection
-        Implements IEnumerable(Of Node)
-        Private ReadOnly m_List As New List(Of Node)
+        Inherits ObjectModel.Collection(Of Node)
         Private ReadOnly m_View As TreeListView
 
         Friend Sub New(ByVal view As TreeListView)
             m_View = view
         End Sub
 
-        Public Sub Add(ByVal n As Node)
-            If Not m_List.Contains(n) Then m_List.Add(n)
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal n As Node)
+            If Not Contains(n) Then MyBase.InsertItem(index, n)
             m_View.NodesChanged()
         End Sub
 
-        Public Sub Clear()
-            m_List.Clear()
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
             m_View.NodesChanged()
         End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_List.Count
-            End Get
-        End Property
-
-        Public Function Contains(ByVal n As Node) As Boolean
-            Return m_List.Contains(n)
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of Node) Implements IEnumerable(Of Node).GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
     End Class
 
     Public Class RowSetting
