@@ -48,7 +48,7 @@ Namespace TList
             Get
                 If m_Owner Is Nothing Then Return Nothing
                 Dim i As Integer = m_Owner.IndexOf(Me)
-                If i + 1 < m_Owner.Count Then Return m_Owner(i + 1)
+                If i >= 0 AndAlso i + 1 < m_Owner.Count Then Return m_Owner(i + 1)
                 Return Nothing
             End Get
         End Property
