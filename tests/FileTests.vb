@@ -4,8 +4,7 @@ Imports KeeperConf
 Public Class FileTests
 
     Private Shared Function CopyOf(ByVal name As String, ByVal dest As String) As String
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "kc-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
+        Dim dir As String = Ui.TempDir()
         File.Copy(Ui.Data(name), Path.Combine(dir, dest))
         Return Path.Combine(dir, dest)
     End Function

@@ -20,8 +20,7 @@ Public Class HelpTests
     <Fact>
     Public Sub ActivationWritesTheKeyRequestAndRefusesMissingForeignAndDamagedKeys()
         Ui.Run(Sub()
-                   Dim dir As String = Path.Combine(Path.GetTempPath(), "kc-" & Guid.NewGuid().ToString("N"))
-                   Directory.CreateDirectory(dir)
+                   Dim dir As String = Ui.TempDir()
                    Dim request As String = Path.Combine(dir, "ForKey.sgr")
                    Dim damaged As String = Path.Combine(dir, "Key.sgr")
                    File.WriteAllText(damaged, "not a key")

@@ -174,8 +174,7 @@ STATE = dword:266256
     ''' <summary>Scans this computer from a repository of a computer of the system type given with
     ''' Windows 10 and the registry sections given, and returns the main window.</summary>
     Private Function ScanRepository(ByVal systemType As String, ByVal registry As String) As frmMain
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "kc-reg-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(dir)
+        Dim dir As String = Ui.TempDir()
         File.WriteAllText(Path.Combine(dir, "127.0.0.1.wmi"), "[Win32_ComputerSystem]" & vbLf & "Name = ""TESTPC""" & vbLf & "SystemType = """ & systemType & """" & vbLf &
                           "[Win32_OperatingSystem]" & vbLf & "Caption = ""Windows 10""" & vbLf & "Version = ""10.0.19045""" & vbLf & registry)
         Environment.SetEnvironmentVariable("KEEPERCONF_WMI_REPOSITORY", dir)

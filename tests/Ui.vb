@@ -196,6 +196,11 @@ Public Module Ui
         Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), Manufacturer, Product)
     End Function
 
+    ''' <summary>A new empty folder of the test's own.</summary>
+    Public Function TempDir() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kc-" & Guid.NewGuid().ToString("N"))).FullName
+    End Function
+
     ''' <summary>A file of tests/data, as copied beside the tests.</summary>
     Public Function Data(ByVal name As String) As String
         Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", name)
