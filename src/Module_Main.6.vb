@@ -96,7 +96,13 @@ Partial Module Module_Main
         Else
             tUserName = tt
             tt = GetSetting(MyName, MySection, nameUsPass, "")
-            tPassword = tt
+            ' The password is stored encrypted for the current user; one stored in plain text
+            ' is read as it stands.
+            Try
+                tPassword = System.Text.Encoding.Unicode.GetString(ProtectedData.Unprotect(Convert.FromBase64String(tt), Nothing, DataProtectionScope.CurrentUser))
+            Catch ex As Exception
+                tPassword = tt
+            End Try
 
             tt = GetSetting(MyName, MySection, nameCurUser, "")
             Try
@@ -110,7 +116,7 @@ Partial Module Module_Main
 
     Sub SetSettings()
         SaveSetting(MyName, MySection, nameUsName, tUserName)
-        SaveSetting(MyName, MySection, nameUsPass, tPassword)
+        SaveSetting(MyName, MySection, nameUsPass, Convert.ToBase64String(ProtectedData.Protect(System.Text.Encoding.Unicode.GetBytes(tPassword), Nothing, DataProtectionScope.CurrentUser)))
         SaveSetting(MyName, MySection, nameCurUser, bCurrent.ToString)
     End Sub
 

@@ -87,7 +87,12 @@ Public Class ScanTests
                                      f.MenuItemSecurityUser.PerformClick()
                                  End Sub
                    setUser("TESTPC\admin", "wrong", False)
-                   Assert.Equal({"TESTPC\admin", "wrong", "False"}, {GetSetting(MyName, MySection, nameUsName), GetSetting(MyName, MySection, nameUsPass), GetSetting(MyName, MySection, nameCurUser)})
+                   Assert.Equal({"TESTPC\admin", "False"}, {GetSetting(MyName, MySection, nameUsName), GetSetting(MyName, MySection, nameCurUser)})
+                   ' The password is not stored as typed, and the next start reads it back.
+                   Assert.DoesNotContain("wrong", GetSetting(MyName, MySection, nameUsPass))
+                   tPassword = ""
+                   GetSettings()
+                   Assert.Equal("wrong", tPassword)
                    Assert.StartsWith("Unauthorized access: Access is denied", Ui.Scan(f))
                    setUser("TESTPC\admin", "wrong", True)
                    Assert.StartsWith(Done, Ui.Scan(f))
