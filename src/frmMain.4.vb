@@ -708,8 +708,8 @@ Partial Public Class frmMain
                     ' yet seen.
                     DRegistryAntiVirus(Upd_AL, FCfk, GID, RegistryScope)
                 End If
-                ' FCfk starts as Nothing and is only closed here on the normal path, so it is
-                ' checked before Close.
+                ' FCfk starts as Nothing and is closed here on the normal path and in the catch
+                ' below when a step throws, so it is checked before Close.
                 If Not (FCfk Is Nothing) Then
                     FCfk.Close()
                 End If
@@ -719,6 +719,7 @@ Partial Public Class frmMain
             ' Cfk returns an empty string on success and the error text on failure. Callers tell
             ' the two cases apart by whether the result is empty.
             Cfk = SM_Err_Scan & " " & ex.Message
+            If Not (FCfk Is Nothing) Then FCfk.Close()
         End Try
     End Function
 
@@ -754,10 +755,11 @@ Partial Public Class frmMain
                 ' A missing file only shows the not-found message. The list and fN are left as
                 ' they were.
                 If File.Exists(fN1) Then
+                    Dim SR As StreamReader = Nothing
                     Try
 
                         Dim Lst As New FileInfo(fN1)
-                        Dim SR As StreamReader = Lst.OpenText
+                        SR = Lst.OpenText
                         Dim Li As String = SR.ReadLine
 
                         Dim LHost As String = ""
@@ -816,6 +818,7 @@ Partial Public Class frmMain
                         End If
                         SR.Close()
                     Catch ex As Exception
+                        If Not (SR Is Nothing) Then SR.Close()
                         MsgShow(Me, ex.Message, 2, "")
                     End Try
                 Else

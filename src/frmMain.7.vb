@@ -135,7 +135,7 @@ Partial Public Class frmMain
                 If fmSave.Save = True Then
 
                     'Namber for html file
-                    sNameSaveFile = fN.Substring(0, fN.LastIndexOf("."))
+                    sNameSaveFile = Path.ChangeExtension(fN, Nothing)
                     sNameSaveFile = sNameSaveFile & ".html"
 
                     Using fDSave = New SaveFileDialog()
@@ -160,7 +160,7 @@ Partial Public Class frmMain
                             sw.WriteLine("<html>")
                             sw.WriteLine("<head>")
                             sw.WriteLine("<meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8"">")
-                            sw.WriteLine("<title>" + fN.Substring(0, fN.IndexOf(RCfk)) + "</title>")
+                            sw.WriteLine("<title>" + Net.WebUtility.HtmlEncode(Path.ChangeExtension(fN, Nothing)) + "</title>")
                             sw.WriteLine("</head>")
                             sw.WriteLine("<body>")
                             sw.WriteLine("<table border=""0"" width=""776"" id=""table1"">")
@@ -251,19 +251,19 @@ Partial Public Class frmMain
     Private Sub WriteData(ByRef Sw As StreamWriter, ByRef TLsvData As TList.TreeListView, t As TreeNode)
         Sw.WriteLine("<tr>")
         Sw.WriteLine("<td colspan=""2"">")
-        Sw.WriteLine("<p align=""center""><b><font face=""Arial"" size=""2"">" + t.Text + "</font></b></td>")
+        Sw.WriteLine("<p align=""center""><b><font face=""Arial"" size=""2"">" + Net.WebUtility.HtmlEncode(t.Text) + "</font></b></td>")
         Sw.WriteLine("</tr>")
 
         Dim n, nx As TList.Node
         For Each n In TLsvData.Nodes
             Sw.WriteLine("<tr>")
             Sw.WriteLine("<td width=""99%"" colspan=""2"" bgcolor=""#F0F8FF"">")
-            Sw.WriteLine("<font face=""Arial"" size=""2"">" + n.Item(0) + "</font></td>")
+            Sw.WriteLine("<font face=""Arial"" size=""2"">" + Net.WebUtility.HtmlEncode(n.Item(0)) + "</font></td>")
             Sw.WriteLine("</tr>")
             For Each nx In n.Nodes
                 Sw.WriteLine("<tr>")
-                Sw.WriteLine("<td width=""26%""><font face=""Arial"" size=""2"">" + nx.Item(0) + "</font></td>")
-                Sw.WriteLine("<td width=""72%""><font face=""Arial"" size=""2"">" + nx.Item(1) + "</font></td>")
+                Sw.WriteLine("<td width=""26%""><font face=""Arial"" size=""2"">" + Net.WebUtility.HtmlEncode(nx.Item(0)) + "</font></td>")
+                Sw.WriteLine("<td width=""72%""><font face=""Arial"" size=""2"">" + Net.WebUtility.HtmlEncode(nx.Item(1)) + "</font></td>")
                 Sw.WriteLine("</tr>")
             Next
         Next

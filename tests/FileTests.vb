@@ -26,6 +26,16 @@ Public Class FileTests
                    Assert.Equal({"The file format isn't recognized"}, said)
                    Assert.Equal(0, f.TLsvData.Nodes.Count)
                    Assert.Equal("", f.lblFile.Text)
+
+                   ' An empty file is refused with the error, and is not left open.
+                   Dim empty As String = Path.Combine(Ui.TempDir(), "empty.cfk")
+                   File.WriteAllText(empty, "")
+                   Ui.AnswerFile(empty)
+                   Ui.AnswerMessage(said)
+                   f.MenuItemFileOpen.PerformClick()
+                   Assert.Equal(2, said.Count)
+                   Using New FileStream(empty, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                   End Using
                End Sub)
     End Sub
 
@@ -68,6 +78,18 @@ Public Class FileTests
                                          End Sub)
                    f.MenuItemFileSave.PerformClick()
                    Assert.Equal({True, False, True}, ticks.Take(3))
+
+                   ' A report opened under another extension is saved too, titled by its name.
+                   Dim upper As String = CopyOf("sample.cfk", "UPPER.CFK")
+                   Ui.AnswerFile(upper)
+                   f.MenuItemFileOpen.PerformClick()
+                   Ui.Answer(Of frmSave)(Sub(d) d.BtnOKCancelControl1.BtnOKControl1.Button1.PerformClick())
+                   html = Path.ChangeExtension(upper, ".html")
+                   Ui.AnswerFile(html)
+                   f.MenuItemFileSave.PerformClick()
+                   text = File.ReadAllText(html)
+                   Assert.Contains("<title>" & Path.ChangeExtension(upper, Nothing) & "</title>", text)
+                   Assert.EndsWith("</html>", text.TrimEnd())
                End Sub)
     End Sub
 
@@ -86,11 +108,25 @@ Public Class FileTests
     Public Sub ExitClosesTheWindowAlsoWhileAScanRuns()
         Ui.Run(Sub()
                    Dim f As frmMain = Ui.OpenMain()
+                   Dim cfk As String = Path.Combine(Ui.CfkDir, "LOCALHOST.cfk")
+                   ' The scan is held once the computer's section is written, until Exit stops it.
+                   Dim written As New Threading.ManualResetEvent(False)
+                   AddHandler f.ThreadLabel, Sub(s As String, v As Integer)
+                                                 If v = 10 Then
+                                                     written.Set()
+                                                     Threading.Thread.Sleep(Threading.Timeout.Infinite)
+                                                 End If
+                                             End Sub
                    f.btnCurrComp.PerformClick()
+                   Ui.WaitFor(Function() written.WaitOne(0))
                    f.MenuItemExit.PerformClick()
                    Assert.True(f.IsDisposed)
                    Threading.Thread.Sleep(500)
                    Application.DoEvents()
+                   ' The report is written as far as the scan got, and closed.
+                   Using s As New FileStream(cfk, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                       Assert.Contains("IPAddress = 127.0.0.1", New StreamReader(s).ReadToEnd())
+                   End Using
                End Sub)
     End Sub
 
