@@ -96,8 +96,7 @@ Partial Module Module_Main
             Select Case S
                 Case "VideoArchitecture"
                     Select Case S1
-                        ' Code "3" is turned into empty text rather than being left as the number.
-                        Case "3" : S1 = ""
+                        Case "3" : S1 = "CGA"
                         Case "4" : S1 = "EGA"
                         Case "5" : S1 = "VGA"
                         Case "6" : S1 = "SVGA"

@@ -384,7 +384,7 @@ Partial Public Class frmMain
 
                     ' Only minutes and seconds are displayed. For example, a 75-second scan shows
                     ' "01:15".
-                    tExec = endTime.TimeOfDay - startTime.TimeOfDay
+                    tExec = endTime - startTime
                     RaiseEvent ThreadLabel(SM_OK_Scan + " (time - " + tExec.Minutes.ToString.PadLeft(2, "0"c) + ":" + tExec.Seconds.ToString.PadLeft(2, "0"c) + ")", 0)
 
                     ' Only scans started from the text box (nComp empty) are counted against the

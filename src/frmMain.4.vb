@@ -173,7 +173,7 @@ Partial Public Class frmMain
                 '**********************************************************************
                 ' Processor
                 '**********************************************************************
-                If EnableGrConf("[PhysicalMemory") Then
+                If EnableGrConf("[Processor") Then
                     ReDim Fields(24)
                     Array.Clear(Fields, 0, 25)
                     Fields(0) = "DeviceID"
