@@ -58,7 +58,7 @@ Public Class frmSearch
     Private Sub frmSearch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Заполним поле поиска значением из узла
         If TreeListViewF Is Nothing = False Then
-            If TreeListViewF.FocusedNode Is DBNull.Value = False Then
+            If TreeListViewF.FocusedNode Is Nothing = False Then
                 Dim s As String = TreeListViewF.FocusedNode.Item(0)
                 ' This uses the same 250-character cap as the search text, e.g. a 300-character
                 ' value fills the box with its first 250.
@@ -92,9 +92,12 @@ Public Class frmSearch
                 Dim T1 As TList.Node
                 ' Start after the focused node in depth-first order: its first child, else its
                 ' next sibling, else the next sibling of the nearest ancestor that has one. The
-                ' focused node is skipped, so repeated clicks move on to the next match.
+                ' focused node is skipped, so repeated clicks move on to the next match. With no
+                ' focused node the search starts at the first node.
                 Dim T As TList.Node = TreeListViewF.FocusedNode
-                If T.Nodes.Count > 0 Then
+                If T Is Nothing Then
+                    If TreeListViewF.Nodes.Count > 0 Then T1 = TreeListViewF.Nodes.Item(0)
+                ElseIf T.Nodes.Count > 0 Then
                     T1 = T.Nodes.Item(0)
                 Else                        'Есть ли последующий узел
                     T1 = T.NextSibling
