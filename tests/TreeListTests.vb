@@ -30,6 +30,10 @@ Public Class TreeListTests
                        Assert.Equal(Color.FromArgb(240, 248, 255).ToArgb, b.GetPixel(300, 18 + 9).ToArgb)
                        Assert.Equal(SystemColors.Window.ToArgb, b.GetPixel(300, 36 + 9).ToArgb)
                    End Using
+                   ' A column converts to the constructor call that the designer writes for it.
+                   Dim column As TList.TreeListColumn = f.TLsvData.Columns(1)
+                   Dim made = CType(CType(ComponentModel.TypeDescriptor.GetConverter(column).ConvertTo(column, GetType(ComponentModel.Design.Serialization.InstanceDescriptor)), ComponentModel.Design.Serialization.InstanceDescriptor).Invoke(), TList.TreeListColumn)
+                   Assert.Equal({column.Fieldname, column.Caption}, {made.Fieldname, made.Caption})
                End Sub)
     End Sub
 

@@ -21,7 +21,7 @@ Namespace TList
             If destType Is GetType(String) Then
                 Dim Column As TreeListColumn = CType(value, TreeListColumn)
                 Return String.Format("{0}, {1}", Column.Caption, Column.Fieldname)
-            ElseIf destType Is GetType(InstanceDescriptor) AndAlso value Is GetType(TreeListColumn) Then
+            ElseIf destType Is GetType(InstanceDescriptor) AndAlso TypeOf value Is TreeListColumn Then
                 Dim Column As TreeListColumn = CType(value, TreeListColumn)
                 Dim ctor As ConstructorInfo = GetType(TreeListColumn).GetConstructor(New Type() {GetType(String), GetType(String)})
                 Return New InstanceDescriptor(CType(ctor, MemberInfo), New Object() {Column.Fieldname, Column.Caption}, False)
