@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports KeeperConf
 
-''' <summary>The code converters of the scan writers (Module_Main.7): a code they do not know
+''' <summary>The code converters of the scan writers (Module_Main.DSelect.vb): a code they do not know
 ''' and a property of another class are left as they came.</summary>
 Public Class ConverterTests
 
