@@ -34,7 +34,7 @@ Partial Module Module_Main
     Public sTrial As String = " - Trial"
     Public sName As String = "Определение конфигурации компьютера"
 
-    Public sРyphen As String = " - "
+    Public sHyphen As String = " - "
 
     Public agree_file As String = "\rus\"
 

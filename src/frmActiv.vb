@@ -255,7 +255,7 @@ Public Class frmActiv
                 If bool_reg = False Then
                     Owner.Text = sName + sTrial
                 Else
-                    Owner.Text = sName + sРyphen + POwnerAct
+                    Owner.Text = sName + sHyphen + POwnerAct
                 End If
             End If
             Me.Close()

@@ -26,15 +26,15 @@ Partial Public Class frmMain
 
 
 
-        Dim GID As String
-        Dim GCaption As String
-        Dim GDescription As String
-        Dim GlobalID As String
-        Dim GetMP As String
+        Dim SystemType As String
+        Dim WinVer As String
+        Dim AutoUpdateState As String
+        Dim WinDefendState As String
+        Dim FirewallState As String
         Dim LstRCfk As FileInfo
         Dim FCfk As StreamWriter
         Dim GetA As Boolean
-        Dim Upd As String
+        Dim DefenderWorking As String
         Dim DevNodeKey As String
 
         Try
@@ -45,23 +45,24 @@ Partial Public Class frmMain
             LstRCfk = New FileInfo(PCfkDir & "\" & DeviceName)
             FCfk = Nothing
             GetA = False
-            ' GID, GCaption, GDescription, GetMP, GlobalID and Upd are reset only here and then
-            ' passed to every call in the scan. A value left in them by one step can reach the
-            ' later steps, such as DirectX, automatic update, firewall and Defender.
-            GID = "32"
-            GCaption = ""
-            GDescription = ""
-            GlobalID = ""
-            GetMP = ""
-            Upd = ""
+            ' SystemType, WinVer, AutoUpdateState, FirewallState, WinDefendState and
+            ' DefenderWorking are reset only here and then passed to every call in the scan. A
+            ' value left in them by one step can reach the later steps, such as DirectX, automatic
+            ' update, firewall and Defender.
+            SystemType = "32"
+            WinVer = ""
+            AutoUpdateState = ""
+            WinDefendState = ""
+            FirewallState = ""
+            DefenderWorking = ""
 
             ' One list is shared by the software pass and the antivirus pass, and it is created
             ' fresh for every machine, so entries never carry over between hosts.
-            Dim Upd_AL As New List(Of RUpdate)
+            Dim LAntiVirus As New List(Of RUpdate)
 
-            Dim Entry_AL1 As New List(Of String)
-            Dim Entry_AL2 As New List(Of String)
-            Dim Entry_AL3 As New List(Of String)
+            Dim LstCDDVD As New List(Of String)
+            Dim LstFloppy As New List(Of String)
+            Dim LstModem As New List(Of String)
 
             FieldsV = Nothing
             FieldsH = Nothing
@@ -94,8 +95,8 @@ Partial Public Class frmMain
             ' This is the only query that runs whatever the group settings are, because its GetA
             ' result decides whether the machine is scanned at all. It also passes GetA and
             ' LstRCfk, where most later calls pass True and Nothing.
-            D(IPComp, Scope, "Win32_ComputerSystem", Fields, FCfk, GetA, LstRCfk, Nothing, GID, GCaption, GDescription, GetMP, _
-            GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+            D(IPComp, Scope, "Win32_ComputerSystem", Fields, FCfk, GetA, LstRCfk, Nothing, SystemType, WinVer, AutoUpdateState, FirewallState, _
+            WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
             ' The rest of the scan runs only when GetA is True after the first query. GetA starts
             ' False, so if that call leaves it unchanged, nothing more is written, fN keeps its
             ' previous value and Cfk returns an empty string.
@@ -123,8 +124,8 @@ Partial Public Class frmMain
                     Fields(3) = "Product"
                     Fields(4) = "SerialNumber"
                     Fields(5) = "Version"
-                    D(IPComp, Scope, "Win32_BaseBoard", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_BaseBoard", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 '**********************************************************************
                 ' Version de Bios
@@ -140,8 +141,8 @@ Partial Public Class frmMain
                     Fields(5) = "Version"
                     Fields(6) = "CurrentLanguage"
                     Fields(7) = "Status"
-                    D(IPComp, Scope, "Win32_Bios", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, GDescription, GetMP, _
-                    GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_Bios", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, AutoUpdateState, FirewallState, _
+                    WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 RaiseEvent ThreadLabel("", 20)
                 '**********************************************************************
@@ -166,8 +167,8 @@ Partial Public Class frmMain
                     Fields(13) = "InterleaveDataDepth"
                     Fields(14) = "Tag"
 
-                    D(IPComp, Scope, "Win32_PhysicalMemory", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_PhysicalMemory", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '**********************************************************************
@@ -202,8 +203,8 @@ Partial Public Class frmMain
                     Fields(23) = "CpuStatus"
                     Fields(24) = "Status"
 
-                    D(IPComp, Scope, "Win32_Processor", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_Processor", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 RaiseEvent ThreadLabel("", 30)
@@ -226,8 +227,8 @@ Partial Public Class frmMain
                     Fields(10) = "TcpipNetbiosOptions"
                     ' Unlike D, DSelect takes a condition text. Here it is DHCPEnabled=true, so
                     ' the result depends on that condition as well as on the group setting.
-                    DSelect(IPComp, Scope, "Win32_NetworkAdapterConfiguration", Fields, FCfk, " DHCPEnabled=true ", True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    DSelect(IPComp, Scope, "Win32_NetworkAdapterConfiguration", Fields, FCfk, " DHCPEnabled=true ", True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
 
@@ -272,8 +273,8 @@ Partial Public Class frmMain
                 ' The operating system section has no group check, so it always runs. It is also
                 ' the only class query that receives RegistryScope.
                 D(IPComp, Scope, "Win32_OperatingSystem", Fields, FCfk, True, Nothing, RegistryScope, _
-                  GID, GCaption, _
-                GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                  SystemType, WinVer, _
+                AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
 
                 '**********************************************************************
                 ' Internet Explorer Version
@@ -286,7 +287,7 @@ Partial Public Class frmMain
                 ' DirectX Version
                 '**********************************************************************
                 If EnableGrConf("[DirectX") Then
-                    GetDirectX(RegistryScope, FCfk, GCaption)
+                    GetDirectX(RegistryScope, FCfk, WinVer)
                 End If
 
                 RaiseEvent ThreadLabel("", 40)
@@ -317,8 +318,8 @@ Partial Public Class frmMain
                     Fields(17) = "Availability"
                     Fields(18) = "Status"
 
-                    D(IPComp, Scope, "Win32_VideoController", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_VideoController", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 '**********************************************************************
                 ' Moniteurs
@@ -348,8 +349,8 @@ Partial Public Class frmMain
                     Fields(13) = "SectorsPerTrack"
                     Fields(14) = "SerialNumber"
                     Fields(15) = "Status"
-                    D(IPComp, Scope, "Win32_DiskDrive", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_DiskDrive", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 ' DiskDrive is part of this condition, so the PnP query still runs when only disks
@@ -364,9 +365,9 @@ Partial Public Class frmMain
                     Fields(4) = "Status"
                     ' Like the first call, this one passes GetA and LstRCfk rather than True and
                     ' Nothing. It must run before the CD-ROM, floppy and modem loops below, since
-                    ' those loops only write what Entry_AL1 to Entry_AL3 hold afterwards.
-                    DSelect(IPComp, Scope, "Win32_PnPEntity", Fields, FCfk, "", GetA, LstRCfk, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    ' those loops only write what LstCDDVD to LstModem hold afterwards.
+                    DSelect(IPComp, Scope, "Win32_PnPEntity", Fields, FCfk, "", GetA, LstRCfk, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '**********************************************************************
@@ -374,9 +375,9 @@ Partial Public Class frmMain
                 '**********************************************************************
                 Dim F As String = ""
                 If EnableGrConf("[Device_CDROM") Then
-                    ' Entry_AL1 to Entry_AL3 start empty and are touched only by the query calls
+                    ' LstCDDVD to LstModem start empty and are touched only by the query calls
                     ' above. If the PnP query was skipped, these loops write nothing.
-                    For Each F In Entry_AL1
+                    For Each F In LstCDDVD
                         FCfk.WriteLine(F)
                     Next
                 End If
@@ -384,7 +385,7 @@ Partial Public Class frmMain
                 ' Floppy
                 '**********************************************************************
                 If EnableGrConf("[Device_Floppy") Then
-                    For Each F In Entry_AL2
+                    For Each F In LstFloppy
                         FCfk.WriteLine(F)
                     Next
                 End If
@@ -392,7 +393,7 @@ Partial Public Class frmMain
                 ' Modem
                 '**********************************************************************
                 If EnableGrConf("[Device_Modem") Then
-                    For Each F In Entry_AL3
+                    For Each F In LstModem
                         FCfk.WriteLine(F)
                     Next
                 End If
@@ -415,8 +416,8 @@ Partial Public Class frmMain
                     Fields(8) = "Compressed"
                     Fields(9) = "SupportsDiskQuotas"
                     Fields(10) = "Status"
-                    D(IPComp, Scope, "Win32_LogicalDisk", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_LogicalDisk", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '**********************************************************************
@@ -431,8 +432,8 @@ Partial Public Class frmMain
                     Fields(3) = "PowerManagementSupported"
                     Fields(4) = "Manufacturer"
                     Fields(5) = "Status"
-                    D(IPComp, Scope, "Win32_Keyboard", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_Keyboard", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 '**********************************************************************
                 ' Pointing
@@ -450,8 +451,8 @@ Partial Public Class frmMain
                     Fields(7) = "PointingType"
                     Fields(8) = "PowerManagementSupported"
                     Fields(9) = "Status"
-                    D(IPComp, Scope, "Win32_PointingDevice", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_PointingDevice", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '**********************************************************************
@@ -466,8 +467,8 @@ Partial Public Class frmMain
                     Fields(3) = "ConfigManagerUserConfig"
                     Fields(4) = "PowerManagementSupported"
                     Fields(5) = "Status"
-                    D(IPComp, Scope, "Win32_SoundDevice", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_SoundDevice", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 RaiseEvent ThreadLabel("", 60)
                 '**********************************************************************
@@ -485,8 +486,8 @@ Partial Public Class frmMain
                     Fields(6) = "LastModified"
                     Fields(7) = "Group"
                     Fields(8) = "Status"
-                    D(IPComp, Scope, "Win32_CodecFile", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_CodecFile", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 '**********************************************************************
                 ' Printer
@@ -511,8 +512,8 @@ Partial Public Class frmMain
                     Fields(14) = "PrinterPaperNames"
                     Fields(15) = "PrinterStatus"
                     Fields(16) = "Status"
-                    D(IPComp, Scope, "Win32_Printer", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_Printer", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 '**********************************************************************
                 ' Share
@@ -526,8 +527,8 @@ Partial Public Class frmMain
                     Fields(3) = "Type"
                     Fields(4) = "AllowMaximum"
                     Fields(5) = "Status"
-                    D(IPComp, Scope, "Win32_Share", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_Share", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
                 RaiseEvent ThreadLabel("", 70)
                 '*************************************************************
@@ -547,8 +548,8 @@ Partial Public Class frmMain
                     Fields(8) = "SupportsHotPlug"
                     Fields(9) = "Tag"
                     Fields(10) = "Status"
-                    D(IPComp, Scope, "Win32_SystemSlot", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_SystemSlot", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 If EnableGrConf("[PortConnector") Then
@@ -557,15 +558,15 @@ Partial Public Class frmMain
                     Fields(0) = "InternalReferenceDesignator"
                     Fields(1) = "ConnectorType"
                     Fields(2) = "PortType"
-                    D(IPComp, Scope, "Win32_PortConnector", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_PortConnector", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '****************************************
                 ' Logiciels
                 '****************************************
                 If EnableGrConf("[Product") Or EnableGrConf("[Update") Or EnableGrConf("[AntiVirus") Then
-                    DRegistry(RegistryScope, FCfk, GID, Upd_AL)
+                    DRegistry(RegistryScope, FCfk, SystemType, LAntiVirus)
                 End If
                 '****************************************
                 ' Programmes services
@@ -577,8 +578,8 @@ Partial Public Class frmMain
                     Fields(0) = "GroupName"
                     Fields(1) = "InstallDate"
                     Fields(2) = "UserName"
-                    D(IPComp, Scope, "Win32_LogicalProgramGroup", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_LogicalProgramGroup", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '**********************************************************************
@@ -596,8 +597,8 @@ Partial Public Class frmMain
 
                     ' The condition text here is Location<>'Startup', and it is passed unchanged
                     ' with its leading space.
-                    DSelect(IPComp, Scope, "Win32_StartupCommand", Fields, FCfk, " Location<>'Startup'", True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    DSelect(IPComp, Scope, "Win32_StartupCommand", Fields, FCfk, " Location<>'Startup'", True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 RaiseEvent ThreadLabel("", 80)
@@ -637,8 +638,8 @@ Partial Public Class frmMain
                     Fields(9) = "PasswordRequired"
                     Fields(10) = "LocalAccount"
                     Fields(11) = "Status"
-                    D(IPComp, Scope, "Win32_UserAccount", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                    GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                    D(IPComp, Scope, "Win32_UserAccount", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                    AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 End If
 
                 '**********************************************************************
@@ -656,8 +657,8 @@ Partial Public Class frmMain
 
                 ' Processes and services have no group check and are written for every scanned
                 ' machine.
-                D(IPComp, Scope, "Win32_Process", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                D(IPComp, Scope, "Win32_Process", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 RaiseEvent ThreadLabel("", 90)
 
                 '**********************************************************************
@@ -677,36 +678,36 @@ Partial Public Class frmMain
                 Fields(9) = "ServiceType"
                 Fields(10) = "StartMode"
                 Fields(11) = "State"
-                D(IPComp, Scope, "Win32_Service", Fields, FCfk, True, Nothing, Nothing, GID, GCaption, _
-                GDescription, GetMP, GlobalID, Upd, Upd_AL, Entry_AL1, Entry_AL2, Entry_AL3)
+                D(IPComp, Scope, "Win32_Service", Fields, FCfk, True, Nothing, Nothing, SystemType, WinVer, _
+                AutoUpdateState, FirewallState, WinDefendState, DefenderWorking, LAntiVirus, LstCDDVD, LstFloppy, LstModem)
                 '****************************************
                 ' Automatic Update
                 '****************************************
                 If EnableGrConf("[AutomaticUpdate") Then
-                    DRegistryAutoUpdate(RegistryScope, FCfk, GDescription)
+                    DRegistryAutoUpdate(RegistryScope, FCfk, AutoUpdateState)
                 End If
 
                 '****************************************
                 ' Windows Firewall  Status
                 '****************************************
                 If EnableGrConf("[Firewall") Then
-                    DRegistryFirewall(RegistryScope, FCfk, GetMP)
+                    DRegistryFirewall(RegistryScope, FCfk, FirewallState)
                 End If
                 '****************************************
                 ' Windows Defender Status
                 '****************************************
                 If EnableGrConf("[WindowsDefender") Then
-                    DRegistryDefender(RegistryScope, FCfk, GlobalID, Upd)
+                    DRegistryDefender(RegistryScope, FCfk, WinDefendState, DefenderWorking)
                 End If
                 RaiseEvent ThreadLabel("", 100)
                 '****************************************
                 ' Antivirus Status depuis Windows XP
                 '****************************************
                 If EnableGrConf("[AntiVirus") Then
-                    ' This is the last writer in the scan, and it shares Upd_AL and GID with
-                    ' DRegistry. Moving it earlier would hand it a list the software pass has not
-                    ' yet seen.
-                    DRegistryAntiVirus(Upd_AL, FCfk, GID, RegistryScope)
+                    ' This is the last writer in the scan, and it shares LAntiVirus and SystemType
+                    ' with DRegistry. Moving it earlier would hand it a list the software pass has
+                    ' not yet seen.
+                    DRegistryAntiVirus(LAntiVirus, FCfk, SystemType, RegistryScope)
                 End If
                 ' FCfk starts as Nothing and is closed here on the normal path and in the catch
                 ' below when a step throws, so it is checked before Close.
@@ -762,13 +763,13 @@ Partial Public Class frmMain
                         SR = Lst.OpenText
                         Dim Li As String = SR.ReadLine
 
-                        Dim LHost As String = ""
-                        Dim LGroup As String = ""
-                        Dim LMachine As String = ""
+                        Dim NameSection As String = ""
+                        Dim NamePar As String = ""
+                        Dim ValuePar As String = ""
 
-                        Dim SortJParent As Integer = -1
-                        Dim LID As String = ""
-                        Dim SortJ As Integer = -1
+                        Dim JPar As Integer = -1
+                        Dim StartNamePar As String = ""
+                        Dim IStartNamePar As Integer = -1
 
 
                         ' The first line must contain ProgID, compared without regard to case, or
@@ -781,29 +782,29 @@ Partial Public Class frmMain
                             ' once after all rows are added instead of after each one.
                             TLsvData.BeginUpdate()
                             TLsvData.Nodes.Clear()
-                            ' SetJPar runs before any line is read, so SortJParent is prepared for
-                            ' the selected group's Tag before parsing starts.
-                            SetJPar(TrvGroup.SelectedNode.Tag, SortJParent)
+                            ' SetJPar runs before any line is read, so JPar is prepared for the
+                            ' selected group's Tag before parsing starts.
+                            SetJPar(TrvGroup.SelectedNode.Tag, JPar)
 
                             ' The header line is passed only to Section, untrimmed. Every later
                             ' line is trimmed and goes through both Section and FillData.
                             If Li <> "" Then
-                                Section(TrvGroup.SelectedNode.Tag, SortJParent, LID, SortJ, Li, LHost, LGroup, LMachine, TLsvData)
+                                Section(TrvGroup.SelectedNode.Tag, JPar, StartNamePar, IStartNamePar, Li, NameSection, NamePar, ValuePar, TLsvData)
                             End If
                             While SR.Peek > -1
                                 Li = SR.ReadLine.Trim()
                                 If Li <> "" Then
 
                                     ' Section runs before FillData on each line. Both share the
-                                    ' same locals for host, group, machine, LID and SortJ, so keep
-                                    ' this order.
-                                    Section(TrvGroup.SelectedNode.Tag, SortJParent, LID, SortJ, Li, LHost, LGroup, LMachine, TLsvData)
-                                    FillData(TrvGroup.SelectedNode.Tag, SortJParent, LHost, LGroup, LMachine, LID, SortJ, TLsvData)
+                                    ' section, parameter, value and start parameter locals, so
+                                    ' keep this order.
+                                    Section(TrvGroup.SelectedNode.Tag, JPar, StartNamePar, IStartNamePar, Li, NameSection, NamePar, ValuePar, TLsvData)
+                                    FillData(TrvGroup.SelectedNode.Tag, JPar, NameSection, NamePar, ValuePar, StartNamePar, IStartNamePar, TLsvData)
                                 End If
                             End While
                             ' ShowData runs once, after the whole file has been read, using the
                             ' state the loop leaves behind.
-                            ShowData(SortJParent, TrvGroup.SelectedNode.Tag, LHost, SortJ, TLsvData)
+                            ShowData(JPar, TrvGroup.SelectedNode.Tag, NameSection, IStartNamePar, TLsvData)
                             TLsvData.ExpandAll()
                             TLsvData.EndUpdate()
                         Else

@@ -224,7 +224,7 @@ Partial Public Class frmMain
         If bool_reg = False Then
             Me.Text = sName & sTrial
         Else
-            Me.Text = sName & sРyphen & POwnerAct
+            Me.Text = sName & sHyphen & POwnerAct
         End If
 
         ' Both handlers are attached before any collection can start, so the worker's events

@@ -397,12 +397,12 @@ Partial Public Class frmMain
 
             Catch err As System.Management.ManagementException
                 RaiseEvent ThreadLabel(SM_Err_FailedToAut + err.Message, 0)
-            Catch unauthorizedErg As System.Runtime.InteropServices.COMException
+            Catch rpcErr As System.Runtime.InteropServices.COMException
                 ' A COMException here is reported with the RPC message, the usual result when the
                 ' remote machine cannot be reached.
-                RaiseEvent ThreadLabel(SM_Err_UnableRPC + unauthorizedErg.Message, 0)
-            Catch unauthorizedErg As System.UnauthorizedAccessException
-                RaiseEvent ThreadLabel(SM_Err_UnautAccess + unauthorizedErg.Message, 0)
+                RaiseEvent ThreadLabel(SM_Err_UnableRPC + rpcErr.Message, 0)
+            Catch unauthorizedErr As System.UnauthorizedAccessException
+                RaiseEvent ThreadLabel(SM_Err_UnautAccess + unauthorizedErr.Message, 0)
             End Try
         End If
 

@@ -25,7 +25,7 @@ Public Class frmSearch
         AddHandler btnCancel.KeyDown, AddressOf HandlKey
         AddHandler txtSearch.KeyDown, AddressOf HandlKey
         ' Enter starts a search only from the text box.
-        AddHandler txtSearch.KeyDown, AddressOf HandlKeySring
+        AddHandler txtSearch.KeyDown, AddressOf HandlKeyString
         AddHandler Me.KeyDown, AddressOf HandlKey
 
         'Проверка языка
@@ -49,7 +49,7 @@ Public Class frmSearch
             btnCancel.PerformClick()        'отменить
         End If
     End Sub
-    Private Sub HandlKeySring(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub HandlKeyString(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.Enter Then
             btnSearch.PerformClick()        'найти
         End If
