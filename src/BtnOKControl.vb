@@ -19,11 +19,11 @@ Public Class BtnOKControl
     Dim s3 As String = "Сохранить изменения - F2"
 
     Private Sub init_comp()
-    ' Only "2" selects the English tooltip; the caption is "OK" either way.
-    if Lang = "2" then
-        Button1.Text = "OK"
-        s3 = "Save changes - F2"
-    End If
+        ' Only "2" selects the English tooltip; the caption is "OK" either way.
+        If Lang = "2" Then
+            Button1.Text = "OK"
+            s3 = "Save changes - F2"
+        End If
         ToolTip1.SetToolTip(Me.Button1, s3)
 
     End Sub

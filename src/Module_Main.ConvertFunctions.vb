@@ -35,22 +35,22 @@ Partial Module Module_Main
                     ' integer in text form, or the conversion throws. Each set bit adds one name,
                     ' checked from low bit to high. For example, "66" (64 + 2) gives "Direct,
                     ' Local".
-                    If (S1 And CLng(&H1)) <> CLng(&H0) Then AttrNames = "Queued"
+                    If (S1 And &H1) <> 0 Then AttrNames = "Queued"
                     ' The separator goes in only once a name is already present, so the list never
                     ' starts with a comma.
-                    If (S1 And CLng(&H2)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Direct"
-                    If (S1 And CLng(&H4)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Default"
-                    If (S1 And CLng(&H8)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Shared"
-                    If (S1 And CLng(&H10)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Network"
-                    If (S1 And CLng(&H20)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Hidden"
-                    If (S1 And CLng(&H40)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Local"
-                    If (S1 And CLng(&H80)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "EnableDevQ"
-                    If (S1 And CLng(&H100)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "KeepPrintedJobs"
-                    If (S1 And CLng(&H200)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "DoCompleteFirst"
-                    If (S1 And CLng(&H400)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "WorkOffline"
-                    If (S1 And CLng(&H800)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "EnableBIDI"
-                    If (S1 And CLng(&H1000)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "OnlyRaw"
-                    If (S1 And CLng(&H2000)) <> CLng(&H0) Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Published"
+                    If (S1 And &H2) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Direct"
+                    If (S1 And &H4) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Default"
+                    If (S1 And &H8) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Shared"
+                    If (S1 And &H10) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Network"
+                    If (S1 And &H20) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Hidden"
+                    If (S1 And &H40) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Local"
+                    If (S1 And &H80) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "EnableDevQ"
+                    If (S1 And &H100) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "KeepPrintedJobs"
+                    If (S1 And &H200) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "DoCompleteFirst"
+                    If (S1 And &H400) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "WorkOffline"
+                    If (S1 And &H800) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "EnableBIDI"
+                    If (S1 And &H1000) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "OnlyRaw"
+                    If (S1 And &H2000) <> 0 Then AttrNames = AttrNames + IIf(AttrNames = "", "", ", ") + "Published"
                     ' When no listed bit is set, as with "0", the value is replaced by empty text.
                     S1 = AttrNames
             End Select

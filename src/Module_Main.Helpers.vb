@@ -18,8 +18,6 @@ Partial Module Module_Main
         Dim Nd As Integer = 0
         Dim chQ As Boolean = True
         Dim S1 As String = ""
-        Nd = 0
-        chQ = True
         For Each ch In S
             chQ = True
             If ch = " " And Nd + 1 < S.Length Then
@@ -89,7 +87,6 @@ Partial Module Module_Main
 
     Sub GetSettings()
         Dim tt As String
-        Dim b As Boolean
         tt = GetSetting(MyName, MySection, nameUsName, "")
         If tt = "" Then
             SetSettings()
@@ -106,8 +103,7 @@ Partial Module Module_Main
 
             tt = GetSetting(MyName, MySection, nameCurUser, "")
             Try
-                b = CType(tt, Boolean)
-                bCurrent = b
+                bCurrent = CType(tt, Boolean)
             Catch ex As Exception
             End Try
 
@@ -141,15 +137,13 @@ Partial Module Module_Main
 
     Sub GetParameters(ByRef t As TreeNode)
         Dim tt As String
-        Dim b As Boolean
         tt = GetSetting(MyName, MySectionPar, CStr(t.Tag), "")
         If tt = "" Then
             SaveSetting(MyName, MySectionPar, CStr(t.Tag), CStr(True))
             t.Checked = True
         Else
             Try
-                b = CType(tt, Boolean)
-                t.Checked = b
+                t.Checked = CType(tt, Boolean)
             Catch ex As Exception
             End Try
         End If

@@ -11,7 +11,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetBinaryValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
 
             Dim P As ProdKey = GetProdKey(registry_class, method_invoke_params, SubKey, "")
             WritePar(Sw, "ProductKey", P.ProductKey)
@@ -31,7 +31,7 @@ Partial Module Module_Main
             Dim S As String = ""
 
             ' NDP also holds other subkeys (CDF on some systems); only the versions start with "v".
-            For Each N As String In RegKeys(registry_class, CLng("&H" + Hex(-2147483646)), "SOFTWARE\Microsoft\NET Framework Setup\NDP\")
+            For Each N As String In RegKeys(registry_class, &H80000002L, "SOFTWARE\Microsoft\NET Framework Setup\NDP\")
                 If N.StartsWith("v") Then S = S + IIf(S <> "", ", ", "") + N
             Next
             WritePar(Sw, "NETFramework", S)
@@ -49,7 +49,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             Dim s As String = "SOFTWARE\Microsoft\Internet Explorer\"
 
             ' From IE 10 on, Version keeps "9.x…" for compatibility and svcVersion holds the real one.
@@ -74,7 +74,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
 
             Dim V As String = RegText(registry_class, method_invoke_params, "GetStringValue", "SOFTWARE\Microsoft\DirectX\", "Version")
             If V = "" Then Exit Sub
@@ -115,7 +115,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetBinaryValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             Dim s As String = "SYSTEM\CurrentControlSet\Enum\DISPLAY\"
             Dim b As Boolean = False
 
@@ -167,7 +167,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             Dim HKLM As Object = method_invoke_params("hDefKey")
             Dim s, k As String
             Dim R As RUpdate
@@ -268,7 +268,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             Dim s As String = "SOFTWARE\Microsoft\Security Center\Provider\Av\"
             Dim b As Boolean = False
 
@@ -309,11 +309,11 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             WriteVariables(registry_class, method_invoke_params, Sw, "Environment", "SYSTEM\CurrentControlSet\Control\Session Manager\Environment\")
 
             ' HKEY_USERS: the same parameters with the other hive.
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483645))
+            method_invoke_params("hDefKey") = &H80000003L
             Dim b As Boolean = False
             For Each Sid As String In RegKeys(registry_class, method_invoke_params("hDefKey"), "")
                 ' Local and domain user accounts are S-1-5-21-…; .DEFAULT and the service accounts
@@ -335,7 +335,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             Dim s As String = "SOFTWARE\Microsoft\Microsoft SQL Server\"
             Dim b As Boolean = False
 
@@ -363,7 +363,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetStringValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             Dim s As String = "SOFTWARE\ODBC\ODBCINST.INI\"
             Dim b As Boolean = False
 

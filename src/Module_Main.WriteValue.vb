@@ -21,9 +21,6 @@ Partial Module Module_Main
         Dim S1 As String = ""
         Dim Dat As New Date
         Dim Dat1 As New Date
-        Dim E As Exception
-        Dim E1 As Exception
-        Dim E2 As Exception
         Dim p As Integer
         Dim R As RUpdate
 
@@ -87,7 +84,7 @@ Partial Module Module_Main
                 ElseIf MPath = "Win32_DiskDrive" And S.IndexOf("SerialNumber") >= 0 Then
                     Try
                         S1 = Mo(S).ToString
-                    Catch E
+                    Catch
                     End Try
                     ' When the serial is empty, the last segment of PNPDeviceID after the final
                     ' backslash is used instead.
@@ -95,7 +92,7 @@ Partial Module Module_Main
                         Try
                             S1 = Mo("PNPDeviceID").ToString
                             S1 = S1.Substring(S1.LastIndexOf("\") + 1)
-                        Catch E1
+                        Catch
                         End Try
                     End If
                     If S1 <> "" Then
@@ -291,7 +288,7 @@ Partial Module Module_Main
                         End If
                     End If
                 End If
-            Catch E2
+            Catch
             End Try
         Next
 

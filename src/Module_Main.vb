@@ -140,10 +140,9 @@ Partial Module Module_Main
             ' sValueName inputs.
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetDWORDValue")
 
-            ' Hex gives "80000002" and CLng parses "&H80000002" as a positive Long (2147483650),
-            ' not -2147483646, which is the unsigned HKEY_LOCAL_MACHINE value StdRegProv expects
-            ' in hDefKey.
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            ' The L suffix makes &H80000002 a positive Long (2147483650), not the Integer
+            ' -2147483646: the unsigned HKEY_LOCAL_MACHINE value StdRegProv expects in hDefKey.
+            method_invoke_params("hDefKey") = &H80000002L
             Dim s As String = "SOFTWARE\Microsoft\Windows Defender\"
 
             method_invoke_params("sSubKeyName") = s
@@ -198,7 +197,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetDWORDValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             ' Only the public profile's settings are reported.
             Dim s As String = "SYSTEM\CurrentControlSet\Services\SharedAccess\Parameters\FirewallPolicy\PublicProfile\"
 
@@ -245,7 +244,7 @@ Partial Module Module_Main
             Dim registry_class As New Management.ManagementClass(RegistryScope, New Management.ManagementPath("DEFAULT:StdRegProv"), New Management.ObjectGetOptions)
             Dim method_invoke_params As Management.ManagementBaseObject = registry_class.GetMethodParameters("GetDWORDValue")
 
-            method_invoke_params("hDefKey") = CLng("&H" + Hex(-2147483646))
+            method_invoke_params("hDefKey") = &H80000002L
             ' The first four reads share this subkey; ScheduledInstallDay is read as a DWORD and
             ' the detection and install dates as strings.
             Dim s As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\WindowsUpdate\Auto Update\"

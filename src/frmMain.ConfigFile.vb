@@ -19,10 +19,6 @@ Partial Public Class frmMain
 
         Cfk = ""
         Dim Fields() As String
-        Dim FieldsV(,) As String
-        Dim FieldsH(,) As String
-        Dim FieldsD() As String
-        Dim C As Integer
 
 
 
@@ -35,7 +31,6 @@ Partial Public Class frmMain
         Dim FCfk As StreamWriter
         Dim GetA As Boolean
         Dim DefenderWorking As String
-        Dim DevNodeKey As String
 
         Try
             Dim DeviceName As String
@@ -64,11 +59,6 @@ Partial Public Class frmMain
             Dim LstFloppy As New List(Of String)
             Dim LstModem As New List(Of String)
 
-            FieldsV = Nothing
-            FieldsH = Nothing
-            FieldsD = Nothing
-            C = 0
-            DevNodeKey = ""
 
 
             ' ReDim Fields(14) gives indices 0 to 14, which is 15 names, so the clear count is 15.

@@ -241,8 +241,7 @@ Partial Public Class frmMain
         ' Upper-cased as Cfk names the file, so it is found where names are case-sensitive too.
         Dim hostname As String = hostInfo.HostName.ToUpper
 
-        Dim fExists = File.Exists(PCfkDir & "\" & hostname & RCfk)
-        If fExists = True Then
+        If File.Exists(PCfkDir & "\" & hostname & RCfk) Then
             ' fN is assigned before the refresh, because RefrConfData receives only the tree and
             ' the list, not a file path.
             fN = PCfkDir & "\" & hostname & RCfk

@@ -22,9 +22,8 @@ Partial Public Class frmMain
         Dim s As String
         ' Параметры
         fD.Filter = "Cfk files (*.cfk)|*.cfk|All files (*.*)|*.*"
-        s = PCfkDir
         fD.Title = SSelectFile
-        fD.InitialDirectory = s
+        fD.InitialDirectory = PCfkDir
         ' Go dialog
         fD.ShowDialog()
         s = Trim(fD.FileName)

@@ -323,9 +323,6 @@ Partial Public Class frmMain
             mName = tUserName
             mPwd = tPassword
 
-            If mName <> "" Or mPwd <> "" Then
-            End If
-
             Dim startTime As DateTime = Now
 
 

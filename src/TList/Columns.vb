@@ -24,7 +24,7 @@ Namespace TList
             ElseIf destType Is GetType(InstanceDescriptor) AndAlso TypeOf value Is TreeListColumn Then
                 Dim Column As TreeListColumn = CType(value, TreeListColumn)
                 Dim ctor As ConstructorInfo = GetType(TreeListColumn).GetConstructor(New Type() {GetType(String), GetType(String)})
-                Return New InstanceDescriptor(CType(ctor, MemberInfo), New Object() {Column.Fieldname, Column.Caption}, False)
+                Return New InstanceDescriptor(ctor, New Object() {Column.Fieldname, Column.Caption}, False)
             Else
                 Return MyBase.ConvertTo(context, info, value, destType)
             End If
